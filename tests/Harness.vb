@@ -36,10 +36,13 @@ Public Module Ui
                     Dim oBox As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
                     If oBox IsNot Nothing Then
                         Answer(oBox)
-                    ElseIf Application.OpenForms.Cast(Of Form).Any(Function(f) f.Visible) Then
+                    ElseIf Not bBusy AndAlso Application.OpenForms.Cast(Of Form).Any(Function(f) f.Visible) Then
                         If nStep < oSteps.Length Then
+                            ' Run after this tick, so that a message box the step opens is answered.
                             nStep += 1
-                            oSteps(nStep - 1)()
+                            Dim oStep As Action = oSteps(nStep - 1)
+                            bBusy = True
+                            Application.OpenForms(0).BeginInvoke(New Action(Sub() Perform(oStep)))
                         Else
                             oTimer.Stop()
                             For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -55,6 +58,17 @@ Public Module Ui
         oStart()
         oTimer.Stop()
         Console.WriteLine("DONE")
+    End Sub
+
+    Private bBusy As Boolean
+
+    Private Sub Perform(ByVal oStep As Action)
+        Try
+            oStep()
+        Catch ex As Exception
+            Fail(ex)
+        End Try
+        bBusy = False
     End Sub
 
     ''' <summary>
@@ -118,8 +132,26 @@ Public Class Home
         End Get
     End Property
 
+    ''' <summary>
+    ''' The checkout this test assembly was built in.
+    ''' </summary>
+    Public Shared ReadOnly Property Repo As String
+        Get
+            Dim sFolder As String = Path.GetDirectoryName(GetType(Home).Assembly.Location)
+            Do Until File.Exists(Path.Combine(sFolder, "stubs/db/schema.sql"))
+                sFolder = Path.GetDirectoryName(sFolder)
+            Loop
+            Return sFolder
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' With sIni "" the folder has no alexql.ini.
+    ''' </summary>
     Public Sub New(Optional ByVal sIni As String = Nothing)
-        WriteFile("SelreliaPro/alexql.ini", If(sIni, Ini()))
+        If sIni Is Nothing Then sIni = Ini()
+        Directory.CreateDirectory(Folder)
+        If sIni.Length > 0 Then WriteFile("SelreliaPro/alexql.ini", sIni)
     End Sub
 
     Public Shared Function Ini(Optional ByVal sPassword As String = "alrilor", Optional ByVal sPort As String = Nothing, Optional ByVal sIntegrated As String = "0") As String
@@ -148,16 +180,21 @@ Public Class Home
     Public Function Run(ByVal oScenario As Action, ParamArray sArgs() As String) As String
         Dim oInfo As New ProcessStartInfo("mono", "--debug """ & GetType(Program).Assembly.Location & """ " & String.Join(" ", sArgs.Select(Function(a) """" & a & """")))
         oInfo.UseShellExecute = False
+        oInfo.WorkingDirectory = Path.GetDirectoryName(GetType(Program).Assembly.Location)
         oInfo.RedirectStandardOutput = True
         oInfo.RedirectStandardError = True
         oInfo.EnvironmentVariables("XDG_DATA_HOME") = Folder
+        oInfo.EnvironmentVariables("MONO_HELP_VIEWER") = Path.Combine(Repo, "stubs/help-viewer.sh")
         oInfo.EnvironmentVariables("ALRILOR_SCENARIO") = oScenario.Method.DeclaringType.FullName & "|" & oScenario.Method.Name
         Using oChild As Process = Process.Start(oInfo)
             Dim oError = oChild.StandardError.ReadToEndAsync()
-            Dim sOut As String = oChild.StandardOutput.ReadToEnd()
-            If Not oChild.WaitForExit(120000) Then oChild.Kill()
-            Assert.False(sOut.Contains("FAIL ") Or oChild.ExitCode <> 0, sOut & oError.Result)
-            Return sOut
+            Dim oOut = oChild.StandardOutput.ReadToEndAsync()
+            If Not oChild.WaitForExit(120000) Then
+                oChild.Kill()
+                Assert.True(False, "no end in time: " & oOut.Result)
+            End If
+            Assert.False(oOut.Result.Contains("FAIL ") Or oChild.ExitCode <> 0, oOut.Result & oError.Result)
+            Return oOut.Result
         End Using
     End Function
 End Class
@@ -173,11 +210,7 @@ Public Class Db
     End Property
 
     Public Shared Sub Reset()
-        Dim sFolder As String = Path.GetDirectoryName(GetType(Db).Assembly.Location)
-        Do Until File.Exists(Path.Combine(sFolder, "stubs/db/schema.sql"))
-            sFolder = Path.GetDirectoryName(sFolder)
-        Loop
-        Execute(File.ReadAllText(Path.Combine(sFolder, "stubs/db/schema.sql")))
+        Execute(File.ReadAllText(Path.Combine(Home.Repo, "stubs/db/schema.sql")))
     End Sub
 
     Public Shared Sub Execute(ByVal sSql As String)
