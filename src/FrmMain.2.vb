@@ -101,7 +101,7 @@ Partial Public Class FrmMain
                         lblNomeFile.Visible = True
                         lstCartelle.Visible = True
                         lblIstruzioni.Text = "---- Selezionare la cartella ----"
-                        cmdAddFileMelroNix.Visible = True
+                        cmdAddFileSelreliaPro.Visible = True
 
                         MenuStrip1.Visible = False
 

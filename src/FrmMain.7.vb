@@ -200,7 +200,7 @@ Partial Public Class FrmMain
         MsgBox("MelroNix per PolisWeb Versione " & My.Application.Info.Version.ToString, vbInformation)
     End Sub
 
-    Private Sub HelpdeskMelroNixToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpdeskMelroNixToolStripMenuItem.Click
+    Private Sub HelpdeskMelroNixToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpdeskSelreliaProToolStripMenuItem.Click
         Help.ShowHelp(Me, "http://helpdesk.example/", "")
 
     End Sub
@@ -213,7 +213,7 @@ Partial Public Class FrmMain
     ''' Copies the file in txtFileName into the selected folder, under the name taken from
     ''' txtNomeFile.
     ''' </summary>
-    Private Sub cmdAddFileMelroNix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddFileMelroNix.Click
+    Private Sub cmdAddFileMelroNix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddFileSelreliaPro.Click
         Dim i As Integer
         Dim sFullName As String
 
