@@ -415,7 +415,7 @@ Partial Public Class FrmMain
         Dim sAssegnazione As String
         Dim bRicerca As Boolean
         Dim bCampoSpeciale As Boolean
-        Dim bCampoSpecialeTipo As Boolean
+        Dim bCampoSpecialeTipo As Integer
         Dim sSottoTipo As String
         Dim nTipoUtilizzo As Integer
 
@@ -433,35 +433,36 @@ Partial Public Class FrmMain
         End If
 
 
-        ' Every named assignment sets both special flags, and only "Parte" stores a procedural
-        ' position. Any other assignment stores two False flags and an empty Pos_Proc.
+        ' Every named assignment is special and stores the tipo_campo_speciale code that
+        ' CmdModifica_A_Click stores, 1 Parte to 5 Stato; only "Parte" stores a procedural position.
+        ' Any other assignment stores False, 0 and an empty Pos_Proc.
         Select Case sAssegnazione
             Case "Parte"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 1
                 sSottoTipo = Me.CmbPosizioneProc_A.Text
             Case "Scadenza"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 2
                 sSottoTipo = ""
 
             Case "Riferimento/Sezione"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 3
                 sSottoTipo = ""
 
             Case "Materia"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 4
                 sSottoTipo = ""
 
             Case "Stato"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 5
                 sSottoTipo = ""
             Case Else
                 bCampoSpeciale = False
-                bCampoSpecialeTipo = False
+                bCampoSpecialeTipo = 0
                 sSottoTipo = ""
         End Select
 
@@ -506,7 +507,7 @@ Partial Public Class FrmMain
         Dim sAssegnazione As String
         Dim bRicerca As Boolean
         Dim bCampoSpeciale As Boolean
-        Dim bCampoSpecialeTipo As Boolean
+        Dim bCampoSpecialeTipo As Integer
         Dim sSottoTipo As String
         Dim nTipoUtilizzo As Integer
 
@@ -521,30 +522,30 @@ Partial Public Class FrmMain
         Select Case sAssegnazione
             Case "Parte"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 1
                 sSottoTipo = Me.CmbPosizioneProc_B.Text
             Case "Scadenza"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 2
                 sSottoTipo = ""
 
             Case "Riferimento/Sezione"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 3
                 sSottoTipo = ""
 
             Case "Materia"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 4
                 sSottoTipo = ""
 
             Case "Stato"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 5
                 sSottoTipo = ""
             Case Else
                 bCampoSpeciale = False
-                bCampoSpecialeTipo = False
+                bCampoSpecialeTipo = 0
                 sSottoTipo = ""
         End Select
 
@@ -586,7 +587,7 @@ Partial Public Class FrmMain
         Dim sAssegnazione As String
         Dim bRicerca As Boolean
         Dim bCampoSpeciale As Boolean
-        Dim bCampoSpecialeTipo As Boolean
+        Dim bCampoSpecialeTipo As Integer
         Dim sSottoTipo As String
         Dim nTipoUtilizzo As Integer
 
@@ -602,30 +603,30 @@ Partial Public Class FrmMain
         Select Case sAssegnazione
             Case "Parte"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 1
                 sSottoTipo = Me.CmbPosizioneProc_C.Text
             Case "Scadenza"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 2
                 sSottoTipo = ""
 
             Case "Riferimento/Sezione"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 3
                 sSottoTipo = ""
 
             Case "Materia"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 4
                 sSottoTipo = ""
 
             Case "Stato"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = True
+                bCampoSpecialeTipo = 5
                 sSottoTipo = ""
             Case Else
                 bCampoSpeciale = False
-                bCampoSpecialeTipo = False
+                bCampoSpecialeTipo = 0
                 sSottoTipo = ""
         End Select
 
