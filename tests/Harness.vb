@@ -10,6 +10,7 @@ Imports Npgsql
 ''' </summary>
 Public Module Program
     Public Function Main() As Integer
+        Console.OutputEncoding = Text.Encoding.UTF8
         Dim sScenario() As String = Environment.GetEnvironmentVariable("ALRILOR_SCENARIO").Split("|"c)
         Try
             GetType(Program).Assembly.GetType(sScenario(0)).GetMethod(sScenario(1)).Invoke(Nothing, Nothing)
@@ -25,7 +26,10 @@ End Module
 ''' time on the form's own thread, once the window it acts on is shown.
 ''' </summary>
 Public Module Ui
-    Public ReadOnly Answers As New Queue(Of DialogResult)
+    ''' <summary>
+    ''' The texts of the buttons to press in the next message boxes, such as "No".
+    ''' </summary>
+    Public ReadOnly Answers As New Queue(Of String)
 
     Public Sub Run(ByVal oStart As Action, ParamArray oSteps() As Action)
         Dim nStep As Integer = 0
@@ -81,8 +85,8 @@ Public Module Ui
         Console.Out.Flush()
         Dim oButton As Button = oButtons.First(Function(b) b IsNot Nothing)
         If Answers.Count > 0 Then
-            Dim nWanted As DialogResult = Answers.Dequeue()
-            oButton = oButtons.First(Function(b) b IsNot Nothing AndAlso b.DialogResult = nWanted)
+            Dim sWanted As String = Answers.Dequeue()
+            oButton = oButtons.First(Function(b) b IsNot Nothing AndAlso b.Text.Replace("&", "") = sWanted)
         End If
         oButton.PerformClick()
     End Sub
@@ -100,10 +104,16 @@ Public Module Ui
     End Property
 
     ''' <summary>
-    ''' A click of the user: the control must be enabled, as on screen.
+    ''' A click of the user: the tabs that hold the control are brought forward, and it must be
+    ''' shown and enabled.
     ''' </summary>
     Public Sub Click(ByVal oControl As Control)
-        Assert.True(oControl.Enabled, oControl.Name & " is disabled")
+        Dim oParent As Control = oControl
+        Do While oParent.Parent IsNot Nothing
+            If TypeOf oParent Is TabPage Then CType(oParent.Parent, TabControl).SelectedTab = oParent
+            oParent = oParent.Parent
+        Loop
+        Assert.True(oControl.Visible And oControl.Enabled, oControl.Name & " is hidden or disabled")
         GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oControl, {EventArgs.Empty})
     End Sub
 
@@ -183,6 +193,7 @@ Public Class Home
         oInfo.WorkingDirectory = Path.GetDirectoryName(GetType(Program).Assembly.Location)
         oInfo.RedirectStandardOutput = True
         oInfo.RedirectStandardError = True
+        oInfo.StandardOutputEncoding = Text.Encoding.UTF8
         oInfo.EnvironmentVariables("XDG_DATA_HOME") = Folder
         oInfo.EnvironmentVariables("MONO_HELP_VIEWER") = Path.Combine(Repo, "stubs/help-viewer.sh")
         oInfo.EnvironmentVariables("ALRILOR_SCENARIO") = oScenario.Method.DeclaringType.FullName & "|" & oScenario.Method.Name
@@ -236,3 +247,46 @@ Public Class Db
         Return String.Join(";", oRows)
     End Function
 End Class
+
+''' <summary>
+''' The README's example export with its deadline and hearing moved into the future, and the office
+''' settings that read it.
+''' </summary>
+Public Module Sample
+    Public ReadOnly Deadline As String = Today.AddDays(30).ToString("dd\/MM\/yyyy")
+    Public ReadOnly Hearing As String = Today.AddDays(40).ToString("dd\/MM\/yyyy")
+
+    Public Function Export() As String()
+        Return File.ReadAllLines(Path.Combine(Home.Repo, "example/polisweb.txt")).Select(Function(l) l.Replace("15/12/2026", Deadline).Replace("20/01/2027", Hearing)).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' The zone headings of the example, as saved on the settings tab.
+    ''' </summary>
+    Public Sub Configure()
+        Db.Execute("INSERT INTO ax_pw_parametri (pw_sezione_a, pw_sezione_b, pw_sezione_c, pw_gg_preavviso) VALUES ('Ruolo Generale n.', 'Elenco Parti', 'Storico Eventi', 7)")
+    End Sub
+
+    ''' <summary>
+    ''' A mapping rule as the settings tab stores it; nCode is tipo_campo_speciale.
+    ''' </summary>
+    Public Sub Map(ByVal nSection As Integer, ByVal sLabel As String, ByVal sAssignment As String, ByVal nCode As Integer, Optional ByVal bSearch As Boolean = False, Optional ByVal nUsage As Integer = 0)
+        Db.Execute(String.Format("INSERT INTO ax_pw_parametri_dettagli (idsezione, etichetta, campo_speciale, tipo_campo_speciale, campo_ricerca, assegnazione, pos_proc, tipo_utilizzo) VALUES ({0}, '{1}', {2}, {3}, {4}, '{5}', '', {6})",
+                                 nSection, sLabel, nCode > 0, nCode, bSearch, sAssignment, nUsage))
+    End Sub
+
+    ''' <summary>
+    ''' The example's mappings of the README: every zone A field, both parties, the dated lines.
+    ''' </summary>
+    Public Sub MapAll()
+        Map(1, "Numero di Ruolo", ".Numero di Ruolo", 0, bSearch:=True)
+        Map(1, "Giudice", ".Giudice", 0)
+        Map(1, "Sezione", "Riferimento/Sezione", 3)
+        Map(1, "Materia", "Materia", 4)
+        Map(1, "Stato", "Stato", 5)
+        Map(1, "Prossima Udienza", ".Prossima Udienza", 0)
+        Map(2, "Attore", "Parte", 1)
+        Map(2, "Convenuto", "Parte", 1)
+        Map(3, "Scadenza/Termine", "Scadenza", 2)
+    End Sub
+End Module
