@@ -572,7 +572,8 @@ Partial Public Class FrmMain
             dr = cmd.ExecuteReader
             If dr.HasRows Then
                 dr.Read()
-                codice = dr.Item(0)
+                ' The max is NULL while ax_pratiche is empty; Val makes it 0.
+                codice = Val(dr.Item(0).ToString)
             Else
                 codice = 0
             End If
@@ -612,9 +613,8 @@ Partial Public Class FrmMain
         ' anno1 holds the last two digits of the current year.
         Dim anno1 As String = Mid(Year(Now).ToString, 3)
         Dim nCodiceSezione As Long
-        ' CmbSezione must have a selected item even when sections are off, because it is read
-        ' before Usa_Sezione is checked.
-        nCodiceSezione = Search_Sezione(CmbSezione.SelectedItem.ToString())
+        ' The office is read only when sections are in use; without them CmbSezione is empty.
+        If Usa_Sezione Then nCodiceSezione = Search_Sezione(CmbSezione.SelectedItem.ToString())
         sql = "select max(pr_codice) from ax_pratiche WHERE pr_codice LIKE '"
         If Usa_Sezione Then
             sql = sql & nCodiceSezione & anno1 & "[0-9][0-9][0-9][0-9]%' AND pr_id_sezione=" & nCodiceSezione
