@@ -34,12 +34,12 @@ Public Class SaveTests
         Db.Execute("DELETE FROM ax_pw_parametri_dettagli WHERE assegnazione = 'Scadenza'")
         oHome.Run(AddressOf AddScadenzaMapping_Child)
         Assert.Contains("MSG alrilor: Inserimento pratica (000001) eseguita con successo!", oHome.Run(AddressOf SaveNew_Child))
-        Assert.Equal("000001|ROSSI MARIO  / BANCA ESEMPIO SPA|1234/2026|Dott. Mario Bianchi|" & Sample.Hearing & " 10:00:00|Seconda Civile|Contratti bancari|In corso|1|1|1|1",
+        Assert.Equal("000001|ROSSI MARIO  / BANCA D'ESEMPIO SPA|1234/2026|Dott. Mario Bianchi|" & Sample.Hearing & " 10:00:00|Seconda Civile|Contratti bancari|In corso|1|1|1|1",
                      Db.Rows("SELECT pr_codice, pr_oggetto, pr_rifnum, pr_giudice, to_char(pr_prox_udienza, 'DD/MM/YYYY HH24:MI:SS'), uf_desc_sezione, materia, descrizione_stato, pr_id_titolare, pr_id_responsabile, pr_id_revisore, pr_stato_revisione " &
                              "FROM ax_pratiche JOIN ax_uffici_sezioni ON pr_id_uf_sezione = uf_id_sezione JOIN ax_materie ON pr_materia = id_materia JOIN ax_stato ON pr_id_stato_pratica = id_stato"))
-        Assert.Equal("ROSSI MARIO |C;BANCA ESEMPIO SPA |N", Db.Rows("SELECT ragione_sociale, rif_tipo FROM ax_prat_rif JOIN ax_nomi USING (id_anagrafe) WHERE pr_id_pratica = 1 ORDER BY id_anagrafe"))
+        Assert.Equal("ROSSI MARIO |C;BANCA D'ESEMPIO SPA |N", Db.Rows("SELECT ragione_sociale, rif_tipo FROM ax_prat_rif JOIN ax_nomi USING (id_anagrafe) WHERE pr_id_pratica = 1 ORDER BY id_anagrafe"))
         Assert.Equal(String.Join(";",
-                                 Sample.Deadline & " 09:00|" & CDate(Sample.Deadline).AddDays(-7).ToString("dd\/MM\/yyyy") & " 09:00|Deposito atto di citazione|2|False|1|1|Seconda Civile|Dott. Mario Bianchi|1234/2026",
+                                 Sample.Deadline & " 09:00|" & CDate(Sample.Deadline).AddDays(-7).ToString("dd\/MM\/yyyy") & " 09:00|Deposito atto di citazione (notifica?)|2|False|1|1|Seconda Civile|Dott. Mario Bianchi|1234/2026",
                                  Sample.Hearing & " 09:00|" & CDate(Sample.Hearing).AddDays(-7).ToString("dd\/MM\/yyyy") & " 09:00|Udienza di comparizione|2|False|1|1|Seconda Civile|Dott. Mario Bianchi|1234/2026",
                                  Sample.Hearing & " 10:00|" & CDate(Sample.Hearing).AddDays(-7).ToString("dd\/MM\/yyyy") & " 10:00| |1|False|1|1|Seconda Civile|Dott. Mario Bianchi|1234/2026"),
                      Db.Rows("SELECT to_char(data_ora_scadenza, 'DD/MM/YYYY HH24:MI'), to_char(data_ora_preavviso, 'DD/MM/YYYY HH24:MI'), descrizione_attivita, pu_id_proc, completata, id_anagrafe, re_id_responsabile, ag_curia_sezione, ag_giudice, ag_ruolo " &
@@ -67,11 +67,11 @@ Public Class SaveTests
                    "INSERT INTO ax_pratiche (pr_codice, pr_oggetto, pr_rifnum, pr_giudice, pr_id_uf_sezione, pr_id_responsabile) VALUES ('000007', 'ROSSI / BANCA', '1234/2026', 'Dott. Primo', 1, 1);" &
                    "INSERT INTO ax_nomi (ragione_sociale) VALUES ('Rossi Mario'); INSERT INTO ax_prat_rif VALUES (1, 1, 'C');" &
                    "INSERT INTO ax_agenda (pr_id_pratica, data_ora_scadenza, completata, udienza, provenienza, descrizione_attivita) VALUES " &
-                   "(1, '" & Sample.Deadline & " 09:00:00', false, false, 'POLISWEB', 'Deposito atto di citazione e altro'), (1, '" & Sample.Deadline & " 12:00:00', true, false, 'STUDIO', 'Fatto')")
+                   "(1, '" & Sample.Deadline & " 09:00:00', false, false, 'POLISWEB', 'Deposito atto di citazione (notifica?) e altro'), (1, '" & Sample.Deadline & " 12:00:00', true, false, 'STUDIO', 'Fatto')")
         Assert.Contains("MSG alrilor: Aggiornamento eseguito con successo!", oHome.Run(AddressOf Update_Child))
-        Assert.Equal("Rossi Mario|C;BANCA ESEMPIO SPA |N", Db.Rows("SELECT ragione_sociale, rif_tipo FROM ax_prat_rif JOIN ax_nomi USING (id_anagrafe) ORDER BY id_anagrafe"))
+        Assert.Equal("Rossi Mario|C;BANCA D'ESEMPIO SPA |N", Db.Rows("SELECT ragione_sociale, rif_tipo FROM ax_prat_rif JOIN ax_nomi USING (id_anagrafe) ORDER BY id_anagrafe"))
         Assert.Equal("000007|Dott. Primo|Contratti bancari", Db.Rows("SELECT pr_codice, pr_giudice, materia FROM ax_pratiche JOIN ax_materie ON pr_materia = id_materia"))
-        Assert.Equal("Deposito atto di citazione e altro|1234/2026;Fatto|;Udienza di comparizione|1234/2026", Db.Rows("SELECT descrizione_attivita, ag_ruolo FROM ax_agenda ORDER BY data_ora_scadenza"))
+        Assert.Equal("Deposito atto di citazione (notifica?) e altro|1234/2026;Fatto|;Udienza di comparizione|1234/2026", Db.Rows("SELECT descrizione_attivita, ag_ruolo FROM ax_agenda ORDER BY data_ora_scadenza"))
     End Sub
 
     Public Shared Sub Update_Child()
