@@ -5,7 +5,8 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 need=""
 command -v mono >/dev/null || need="$need mono-devel"
-command -v xvfb-run >/dev/null || need="$need xvfb xauth"
+command -v xvfb-run >/dev/null || need="$need xvfb"
+command -v xauth >/dev/null || need="$need xauth"
 if [ -n "$need" ]; then
     apt-get update >/dev/null
     DEBIAN_FRONTEND=noninteractive apt-get install -y $need >/dev/null
