@@ -11,8 +11,6 @@ Imports NpgsqlTypes
 Namespace Global.System.Data.OleDb
 
     Public Class OleDbConnection
-        Implements IDisposable
-
         Friend ReadOnly Connection As NpgsqlConnection
 
         ''' <summary>
@@ -48,10 +46,6 @@ Namespace Global.System.Data.OleDb
 
         Public Sub Close()
             Connection.Close()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Connection.Dispose()
         End Sub
     End Class
 
@@ -160,7 +154,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Private Shared Function IsNamePart(ByVal ch As Char) As Boolean
-            Return Char.IsLetterOrDigit(ch) OrElse ch = "_"c OrElse ch = "@"c OrElse ch = "#"c
+            Return Char.IsLetterOrDigit(ch) OrElse ch = "_"c
         End Function
 
         ''' <summary>
