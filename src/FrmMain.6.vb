@@ -288,7 +288,7 @@ Partial Public Class FrmMain
                                         ' it carries minutes and seconds.
                                         If InStr(1, Ag_Data, ":") = 0 And Len(Ag_Data) = 13 Then Ag_Data = Ag_Data & ":00:00"
                                         If Scadenza_Exist(nIdPratica, Ag_Data, " ", 1) = False Then
-                                            Insert_Scadenza(Ag_Data, nId_respo, nIdPratica, nIdAnagrafe, Pu_id_udienza, " ", False)
+                                            Insert_Scadenza(Ag_Data, nId_respo, nIdPratica, nIdAnagrafe, Pu_id_udienza, " ", True)
                                         End If
                                         sListaCampo(i, 0) = Extra
                                         sListaCampo(i, 1) = Ag_Data
@@ -298,7 +298,7 @@ Partial Public Class FrmMain
                                             Ag_Data = (sCampo)
                                             If InStr(1, Ag_Data, ":") = 0 And Len(Ag_Data) = 13 Then Ag_Data = Ag_Data & ":00:00"
                                             If Scadenza_Exist(nIdPratica, Ag_Data, " ", 1) = False Then
-                                                Insert_Scadenza(Ag_Data, nId_respo, nIdPratica, nIdAnagrafe, Pu_id_udienza, " ", False)
+                                                Insert_Scadenza(Ag_Data, nId_respo, nIdPratica, nIdAnagrafe, Pu_id_udienza, " ", True)
                                             End If
                                             sListaCampo(i, 0) = Extra
                                             sListaCampo(i, 1) = Ag_Data
@@ -309,7 +309,7 @@ Partial Public Class FrmMain
                                             Ag_Data = (sCampo)
                                             If InStr(1, Ag_Data, ":") = 0 And Len(Ag_Data) = 13 Then Ag_Data = Ag_Data & ":00:00"
                                             If Scadenza_Exist(nIdPratica, Ag_Data, " ", 1) = False Then
-                                                Insert_Scadenza(Ag_Data, nId_respo, nIdPratica, nIdAnagrafe, Pu_id_udienza, " ", False)
+                                                Insert_Scadenza(Ag_Data, nId_respo, nIdPratica, nIdAnagrafe, Pu_id_udienza, " ", True)
                                             End If
                                             sListaCampo(i, 0) = Extra
                                             sListaCampo(i, 1) = Ag_Data

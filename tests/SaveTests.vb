@@ -29,7 +29,7 @@ Public Class SaveTests
     End Sub
 
     <Fact>
-    Public Sub NewCaseSavedWithPartiesFieldsAndAgenda()
+    Public Sub NewCaseSavedWithPartiesFieldsAndAgendaThenUpdatedFromTheSameExport()
         Sample.MapAll()
         Db.Execute("DELETE FROM ax_pw_parametri_dettagli WHERE assegnazione = 'Scadenza'")
         oHome.Run(AddressOf AddScadenzaMapping_Child)
@@ -38,12 +38,16 @@ Public Class SaveTests
                      Db.Rows("SELECT pr_codice, pr_oggetto, pr_rifnum, pr_giudice, to_char(pr_prox_udienza, 'DD/MM/YYYY HH24:MI:SS'), uf_desc_sezione, materia, descrizione_stato, pr_id_titolare, pr_id_responsabile, pr_id_revisore, pr_stato_revisione " &
                              "FROM ax_pratiche JOIN ax_uffici_sezioni ON pr_id_uf_sezione = uf_id_sezione JOIN ax_materie ON pr_materia = id_materia JOIN ax_stato ON pr_id_stato_pratica = id_stato"))
         Assert.Equal("ROSSI MARIO |C;BANCA D'ESEMPIO SPA |N", Db.Rows("SELECT ragione_sociale, rif_tipo FROM ax_prat_rif JOIN ax_nomi USING (id_anagrafe) WHERE pr_id_pratica = 1 ORDER BY id_anagrafe"))
-        Assert.Equal(String.Join(";",
-                                 Sample.Deadline & " 09:00|" & CDate(Sample.Deadline).AddDays(-7).ToString("dd\/MM\/yyyy") & " 09:00|Deposito atto di citazione (notifica?)|2|False|1|1|Seconda Civile|Dott. Mario Bianchi|1234/2026",
-                                 Sample.Hearing & " 09:00|" & CDate(Sample.Hearing).AddDays(-7).ToString("dd\/MM\/yyyy") & " 09:00|Udienza di comparizione|2|False|1|1|Seconda Civile|Dott. Mario Bianchi|1234/2026",
-                                 Sample.Hearing & " 10:00|" & CDate(Sample.Hearing).AddDays(-7).ToString("dd\/MM\/yyyy") & " 10:00| |1|False|1|1|Seconda Civile|Dott. Mario Bianchi|1234/2026"),
-                     Db.Rows("SELECT to_char(data_ora_scadenza, 'DD/MM/YYYY HH24:MI'), to_char(data_ora_preavviso, 'DD/MM/YYYY HH24:MI'), descrizione_attivita, pu_id_proc, completata, id_anagrafe, re_id_responsabile, ag_curia_sezione, ag_giudice, ag_ruolo " &
-                             "FROM ax_agenda WHERE provenienza = 'POLISWEB' AND pr_id_pratica = 1 ORDER BY data_ora_scadenza"))
+        Dim sAgenda As String = String.Join(";",
+                                            Sample.Deadline & " 09:00|" & CDate(Sample.Deadline).AddDays(-7).ToString("dd\/MM\/yyyy") & " 09:00|Deposito atto di citazione (notifica?)|2|False|False|1|1|Seconda Civile|Dott. Mario Bianchi|1234/2026",
+                                            Sample.Hearing & " 09:00|" & CDate(Sample.Hearing).AddDays(-7).ToString("dd\/MM\/yyyy") & " 09:00|Udienza di comparizione|2|False|False|1|1|Seconda Civile|Dott. Mario Bianchi|1234/2026",
+                                            Sample.Hearing & " 10:00|" & CDate(Sample.Hearing).AddDays(-7).ToString("dd\/MM\/yyyy") & " 10:00| |1|True|False|1|1|Seconda Civile|Dott. Mario Bianchi|1234/2026")
+        Dim sAgendaQuery As String = "SELECT to_char(data_ora_scadenza, 'DD/MM/YYYY HH24:MI'), to_char(data_ora_preavviso, 'DD/MM/YYYY HH24:MI'), descrizione_attivita, pu_id_proc, udienza, completata, id_anagrafe, re_id_responsabile, ag_curia_sezione, ag_giudice, ag_ruolo " &
+                                     "FROM ax_agenda WHERE provenienza = 'POLISWEB' AND pr_id_pratica = 1 ORDER BY data_ora_scadenza"
+        Assert.Equal(sAgenda, Db.Rows(sAgendaQuery))
+        ' Updating the case from the same export adds neither its deadlines nor its hearing again.
+        Assert.Contains("MSG alrilor: Aggiornamento eseguito con successo!", oHome.Run(AddressOf Update_Child))
+        Assert.Equal(sAgenda, Db.Rows(sAgendaQuery))
     End Sub
 
     Public Shared Sub AddScadenzaMapping_Child()
