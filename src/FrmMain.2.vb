@@ -480,13 +480,12 @@ Partial Public Class FrmMain
                     CmbTitolare.Items.Add(rs("re_nome"))
                 End While
 
+                CmbResponsabile.SelectedIndex = 0
+                CmbTitolare.SelectedIndex = 0
             End If
             rs.Close()
             rs = Nothing
             cmd = Nothing
-
-            CmbResponsabile.SelectedIndex = 0
-            CmbTitolare.SelectedIndex = 0
 
         End If
 

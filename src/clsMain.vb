@@ -25,9 +25,9 @@ Public Module clsMain
             DATABASE_NAME = cIniFile.ReadIni(PATH_SELRELIA_QUERY, "Connection String", "Initial Catalog")
             USER_NAME = cIniFile.ReadIni(PATH_SELRELIA_QUERY, "Connection String", "User ID")
             PASSWORD_DB = cIniFile.ReadIni(PATH_SELRELIA_QUERY, "Connection String", "User Password")
-            ' The text is converted to Single; any nonzero value selects Windows authentication in
-            ' Db_Conn_Str.
-            INTEGRATED_SECURITY = cIniFile.ReadIni(PATH_SELRELIA_QUERY, "Connection String", "Integrated Security")
+            ' Val reads the text, blank or absent as 0; any nonzero value selects Windows
+            ' authentication in Db_Conn_Str.
+            INTEGRATED_SECURITY = Val(cIniFile.ReadIni(PATH_SELRELIA_QUERY, "Connection String", "Integrated Security"))
             Db_Conn_Str()
             Return True
         Else

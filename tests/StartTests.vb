@@ -30,6 +30,8 @@ Public Class StartTests
     Public Sub ConnectionStringForPasswordAndWindowsSignIn()
         Assert.Contains("DONE", New Home().Run(AddressOf PasswordConnection_Child))
         Assert.Contains("DONE", New Home(Home.Ini(sPassword:="", sIntegrated:="1")).Run(AddressOf SspiConnection_Child))
+        ' A blank Integrated Security, as SQL logins leave it, signs in with the password.
+        Assert.Contains("DONE", New Home(Home.Ini(sIntegrated:="")).Run(AddressOf PasswordConnection_Child))
     End Sub
 
     Public Shared Sub PasswordConnection_Child()
@@ -40,6 +42,16 @@ Public Class StartTests
     Public Shared Sub SspiConnection_Child()
         Ui.Run(AddressOf Startup.Main,
                Sub() Assert.Equal("Provider=SQLOLEDB.1;Integrated Security=SSPI;Persist Security Info=False;Initial Catalog=alrilor;Data Source=localhost," & Home.Port & ";", clsMain.CONNECTION_STRING))
+    End Sub
+
+    <Fact>
+    Public Sub MainWindowOpensWithEveryoneHidden()
+        Db.Execute("UPDATE ax_responsabili SET re_nascondi = true")
+        Assert.Contains("DONE", New Home().Run(AddressOf NobodyListed_Child))
+    End Sub
+
+    Public Shared Sub NobodyListed_Child()
+        Ui.Run(AddressOf Startup.Main, Sub() Assert.Equal(0, Ui.Main.CmbResponsabile.Items.Count))
     End Sub
 
     <Fact>
