@@ -227,8 +227,8 @@ Partial Public Class FrmMain
             cmd.Parameters.AddWithValue("pw_sezione_a", Me.TxtSezA.Text)
             cmd.Parameters.AddWithValue("pw_sezione_b", Me.TxtSezB.Text)
             cmd.Parameters.AddWithValue("pw_sezione_c", Me.TxtSezC.Text)
-            ' The notice period is passed as the raw text of the box.
-            cmd.Parameters.AddWithValue("pw_gg_preavviso", Me.txtGiorniPreAvviso.Text)
+            ' The notice period goes as the number in the box; Val makes a blank or other text 0.
+            cmd.Parameters.AddWithValue("pw_gg_preavviso", CInt(Val(Me.txtGiorniPreAvviso.Text)))
             cmd.ExecuteNonQuery()
         End Using
 

@@ -277,6 +277,7 @@ Partial Public Class FrmMain
                         ' skipped.
                         If Extra = "0" Then
                             'l'utente non vuole l'assegnazione di questo campo generico, la tabella ha un VALORE '0'
+                            dr.Close()
                             Continue For
                         Else
                             If Extra = "pr_prox_udienza" Then
@@ -343,33 +344,37 @@ Partial Public Class FrmMain
 
                 End Select
             End If
+            dr.Close()
         Next
 
         ''aggiornamento pratica
-        SQLstring = "UPDATE ax_pratiche Set "
-        ' Builds "col = ?" pairs with a comma after every entry but the last. For example, with i
-        ' = 2 this gives "UPDATE ax_pratiche Set pr_materia = ?, pr_id_stato_pratica = ? " before
-        ' the WHERE clause.
-        For j = 0 To i - 1
-            If Not j = i - 1 Then
-                SQLstring = SQLstring & sListaCampo(j, 0) & " = ?, "
-            Else
-                SQLstring = SQLstring & sListaCampo(j, 0) & " = ? "
-            End If
-        Next
-
-        SQLstring = SQLstring & " WHERE pr_id_pratica = " & nIdPratica
-        cmdUpdate = New OleDbCommand(SQLstring, clsMain.CNALEX)
-        Try
+        ' With no field to set there is nothing to update.
+        If i > 0 Then
+            SQLstring = "UPDATE ax_pratiche Set "
+            ' Builds "col = ?" pairs with a comma after every entry but the last. For example, with i
+            ' = 2 this gives "UPDATE ax_pratiche Set pr_materia = ?, pr_id_stato_pratica = ? " before
+            ' the WHERE clause.
             For j = 0 To i - 1
-                ' Parameters are added in the same j order used to build the SET list, because OLE
-                ' DB matches them to the "?" placeholders by position.
-                cmdUpdate.Parameters.AddWithValue(sListaCampo(j, 0), sListaCampo(j, 1))
+                If Not j = i - 1 Then
+                    SQLstring = SQLstring & sListaCampo(j, 0) & " = ?, "
+                Else
+                    SQLstring = SQLstring & sListaCampo(j, 0) & " = ? "
+                End If
             Next
-            cmdUpdate.ExecuteNonQuery()
-        Finally
-            If Not cmdUpdate Is Nothing Then cmdUpdate.Dispose()
-        End Try
+
+            SQLstring = SQLstring & " WHERE pr_id_pratica = " & nIdPratica
+            cmdUpdate = New OleDbCommand(SQLstring, clsMain.CNALEX)
+            Try
+                For j = 0 To i - 1
+                    ' Parameters are added in the same j order used to build the SET list, because OLE
+                    ' DB matches them to the "?" placeholders by position.
+                    cmdUpdate.Parameters.AddWithValue(sListaCampo(j, 0), sListaCampo(j, 1))
+                Next
+                cmdUpdate.ExecuteNonQuery()
+            Finally
+                If Not cmdUpdate Is Nothing Then cmdUpdate.Dispose()
+            End Try
+        End If
 
 
         ''devo aggiornare l'agenda
@@ -436,6 +441,8 @@ Partial Public Class FrmMain
                 If Not cmdUpdate Is Nothing Then cmdUpdate.Dispose()
             End Try
 
+        Else
+            dr.Close()
         End If
     End Sub
 
@@ -594,6 +601,7 @@ Partial Public Class FrmMain
                 dr = cmd.ExecuteReader
                 If dr.HasRows = False Then
                     codiceA = n
+                    dr.Close()
                     Exit Do
                 End If
 
@@ -724,6 +732,7 @@ Partial Public Class FrmMain
         If dr.HasRows Then
             dr.Read()
             nId = dr.Item("id_materia").ToString()
+            dr.Close()
         Else 'non esiste, inserisco
             dr.Close()
             dr = Nothing
@@ -765,6 +774,7 @@ Partial Public Class FrmMain
         If dr.HasRows Then
             dr.Read()
             nId = dr.Item("id_stato").ToString()
+            dr.Close()
         Else 'non esiste, inserisco
             dr.Close()
             dr = Nothing

@@ -29,6 +29,7 @@ Partial Public Class FrmMain
             rsLocal.Read()
             ' Ho trovato la sezione ritorno il suo ID
             sRetVal = rsLocal.Item("uf_id_sezione").ToString
+            rsLocal.Close()
         Else
 
             rsLocal.Close()
@@ -66,8 +67,8 @@ Partial Public Class FrmMain
                     , ByVal sDescr As String _
                     , ByVal flagUdienza As Boolean)
 
-        ' Lead-day text that is not a number throws here, before anything is written.
-        Dim np_giorni_preavviso As Double = txtGiorniPreAvviso.Text
+        ' Lead-day text that is not a number counts as 0 days, as the settings save it.
+        Dim np_giorni_preavviso As Double = Val(txtGiorniPreAvviso.Text)
         Dim sql As String = "INSERT Into ax_agenda " _
                 & "(data_ora_scadenza" _
                 & ",id_anagrafe" _

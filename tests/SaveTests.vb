@@ -89,6 +89,25 @@ Public Class SaveTests
     End Sub
 
     <Fact>
+    Public Sub NewCaseSavedWithBlankNoticeDaysAndNoCaseFieldMapped()
+        Sample.Map(2, "Attore", "Parte", 1)
+        Sample.Map(2, "Convenuto", "Parte", 1)
+        Sample.Map(3, "Scadenza/Termine", "Scadenza", 2)
+        Dim sOut As String = oHome.Run(AddressOf SaveWithoutNoticeDays_Child)
+        Assert.Contains("MSG Salvataggio Impostazioni: Impostazioni salvate" & vbLf & "MSG alrilor: Inserimento pratica (000001) eseguita con successo!", sOut)
+        Assert.Equal("0", Db.Rows("SELECT pw_gg_preavviso FROM ax_pw_parametri"))
+        Assert.Equal("ROSSI MARIO  / BANCA D'ESEMPIO SPA|2", Db.Rows("SELECT pr_oggetto, (SELECT count(*) FROM ax_agenda WHERE data_ora_preavviso = data_ora_scadenza) FROM ax_pratiche"))
+    End Sub
+
+    Public Shared Sub SaveWithoutNoticeDays_Child()
+        Ui.Run(AddressOf Startup.Main,
+               Sub() Ui.Main.txtGiorniPreAvviso.Text = "",
+               Sub() Ui.Click(Ui.Main.CmdSalvaImp),
+               Sub() AssignParties(),
+               Sub() Ui.Click(Ui.Main.CmdMemorizza))
+    End Sub
+
+    <Fact>
     Public Sub SaveRefusedWithoutClientOrSelectedCase()
         Sample.MapAll()
         Dim sOut As String = oHome.Run(AddressOf Refused_Child)
