@@ -411,6 +411,8 @@ Partial Public Class FrmMain
         ' Entries in cmbParti read "code - description". filtro(0) is the party code and filtro(1)
         ' is its description.
         filtro = Split(cmbParti.Text, " - ")
+        ' With no party row selected, or no "code - description" entry chosen, nothing is assigned.
+        If LstParti.SelectedItems.Count = 0 Or UBound(filtro) < 1 Then Exit Sub
         ' At most one party may carry code "C". The scan covers every row, including the selected
         ' one.
         If filtro(0).ToString = "C" Then
@@ -572,33 +574,38 @@ Partial Public Class FrmMain
                 End If
 
 
-                ' Only the text between the first and second colon is kept, so "Udienza: ore
-                ' 10:30" yields the value "ore 10".
-                sValore = vTmp(1).ToString
-                sValore = Trim(MdFunction.CleanFromChr(sValore))
+                Try
+                    ' A non-empty line without a colon has no vTmp(1), and the Catch below skips it.
+                    ' Only the text between the first and second colon is kept, so "Udienza: ore
+                    ' 10:30" yields the value "ore 10".
+                    sValore = vTmp(1).ToString
+                    sValore = Trim(MdFunction.CleanFromChr(sValore))
 
-                ' Trim ran before this cut, so the space before the marker survives: "ABC
-                ' rappresentato/a da X" gives nPos 5 and the value "ABC ".
-                nPos = InStr(1, sValore, "rappresentato/a")
-                If nPos > 0 Then
-                    sValore = sValore.Substring(0, nPos - 1)
-                End If
-
-                If sEtichetta.Length > 0 Then
-                    ' Labels with no row in ax_pw_parametri_dettagli get Id 0 and are dropped.
-                    ' With duplicate labels, only the first row returned is used.
-                    nId = SearchItem(sEtichetta)
-                    If nId > 0 Then
-                        nUtilizzo = SearchAssItem(sEtichetta)
-                        AddListMem(nId, sEtichetta, sData, sValore, 1, nUtilizzo)
+                    ' Trim ran before this cut, so the space before the marker survives: "ABC
+                    ' rappresentato/a da X" gives nPos 5 and the value "ABC ".
+                    nPos = InStr(1, sValore, "rappresentato/a")
+                    If nPos > 0 Then
+                        sValore = sValore.Substring(0, nPos - 1)
                     End If
-                End If
+
+                    If sEtichetta.Length > 0 Then
+                        ' Labels with no row in ax_pw_parametri_dettagli get Id 0 and are dropped.
+                        ' With duplicate labels, only the first row returned is used.
+                        nId = SearchItem(sEtichetta)
+                        If nId > 0 Then
+                            nUtilizzo = SearchAssItem(sEtichetta)
+                            AddListMem(nId, sEtichetta, sData, sValore, 1, nUtilizzo)
+                        End If
+                    End If
+                Catch ex As Exception
+
+                End Try
             End If
         Next
     End Sub
 
     ''' <summary>
-    ''' Same as Mem_A for sTestoB as section 2, except that failing lines are skipped.
+    ''' Same as Mem_A for sTestoB as section 2.
     ''' </summary>
     Private Sub Mem_B()
         Dim nPos As Integer
@@ -652,7 +659,7 @@ Partial Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' Same as Mem_A for sTestoC as section 3, except that failing lines are skipped.
+    ''' Same as Mem_A for sTestoC as section 3.
     ''' </summary>
     Private Sub Mem_C()
         Dim nPos As Integer

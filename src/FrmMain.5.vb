@@ -111,6 +111,8 @@ Fine:
             Next
 
         Finally
+            ' After a failure the reader of that item is still open.
+            If Not RSP Is Nothing Then RSP.Close()
         End Try
 
         Me.LstPratiche.Items.Clear()
@@ -127,7 +129,12 @@ Fine:
 
             Do While RSP.Read()
                 search_chk = True
-                AddListPrat(RSP("pr_id_pratica"), RSP("pr_codice"), RSP("pr_oggetto"), Get_Cliente_From_Pratica(RSP("pr_id_pratica")))
+                ' A row that fails to add, such as one with no code, is skipped.
+                Try
+                    AddListPrat(RSP("pr_id_pratica"), RSP("pr_codice"), RSP("pr_oggetto"), Get_Cliente_From_Pratica(RSP("pr_id_pratica")))
+                Catch ex As Exception
+
+                End Try
                 Nrec = Nrec + 1
                 ' The check comes after the increment, so the header query lists at most 26 cases.
                 If Nrec > 25 Then Exit Do

@@ -18,7 +18,10 @@ Public Class ExportTests
         AddCase("000007", "ROSSI MARIO / BANCA", "1234/2026", "ROSSI MARIO")
         AddCase("000008", "VERDI / NERI", "99/2025", "VERDI LUCA")
         Dim oHome As New Home()
-        oHome.WriteExport(Sample.Export())
+        ' A zone A line without a colon is no field.
+        Dim sExport As List(Of String) = Sample.Export().ToList()
+        sExport.Insert(2, "Fascicolo telematico")
+        oHome.WriteExport(sExport.ToArray())
         oHome.Run(AddressOf ExportRead_Child)
     End Sub
 
@@ -26,7 +29,7 @@ Public Class ExportTests
         Ui.Run(AddressOf Startup.Main,
                Sub()
                    Assert.StartsWith("Tribunale di Milano - Consultazione del fascicolo" & vbCrLf & "Ruolo Generale n. 1234/2026" & vbCrLf, Ui.Main.txtFilePW.Text)
-                   Assert.Equal("Numero di Ruolo: 1234/2026" & vbCrLf & "Giudice: Dott. Mario Bianchi" & vbCrLf & "Sezione: Seconda Civile" & vbCrLf & "Materia: Contratti bancari" & vbCrLf & "Stato: In corso" & vbCrLf & "Prossima Udienza: " & Sample.Hearing & " 10:30" & vbCrLf, Ui.Main.sTestoA)
+                   Assert.Equal("Numero di Ruolo: 1234/2026" & vbCrLf & "Fascicolo telematico" & vbCrLf & "Giudice: Dott. Mario Bianchi" & vbCrLf & "Sezione: Seconda Civile" & vbCrLf & "Materia: Contratti bancari" & vbCrLf & "Stato: In corso" & vbCrLf & "Prossima Udienza: " & Sample.Hearing & " 10:30" & vbCrLf, Ui.Main.sTestoA)
                    Assert.Equal("Attore|Convenuto", String.Join("|", Ui.Main.CmbEtichetta_B.Items.Cast(Of String)))
                    Assert.Equal("Scadenza/Termine", String.Join("|", Ui.Main.CmbEtichetta_C.Items.Cast(Of String)))
                    Assert.Equal("Numero di Ruolo|Giudice|Sezione|Materia|Stato|Prossima Udienza|Attore|Convenuto|Scadenza/Termine|Scadenza/Termine", Ui.Column(Ui.Main.LstMemory, 1))
@@ -47,6 +50,8 @@ Public Class ExportTests
         AddCase("000001", "ALTRO / ALTRO", "1234/2026", "ALTRO CLIENTE")
         AddCase("000002", "BANCA / X", "", "banca d''esempio spa")
         AddCase("000003", "VERDI / NERI", "99/2025", "VERDI LUCA")
+        ' A case with no code nor subject is left out of the list.
+        Db.Execute("INSERT INTO ax_pratiche (pr_rifnum) VALUES ('1234/2026')")
         Dim oHome As New Home()
         oHome.WriteExport(Sample.Export())
         oHome.Run(AddressOf FoundInText_Child)
@@ -102,6 +107,8 @@ Public Class ExportTests
     Public Shared Sub Parties_Child()
         Ui.Run(AddressOf Startup.Main,
                Sub()
+                   ' Assegna with no party row selected changes nothing.
+                   Ui.Main.AssegnaToolStripMenuItem.PerformClick()
                    Ui.ClickItem(Ui.Main.LstParti, "Attore")
                    Assert.Equal("ROSSI MARIO ", Ui.Main.TxtDescrizioneParte.Text)
                    Ui.Main.cmbParti.Text = "C - Cliente"
@@ -120,6 +127,24 @@ Public Class ExportTests
                    Ui.Main.cmbParti.Text = "0 - Ignora"
                    Ui.Click(Ui.Main.CmdUpdateParti)
                    Assert.Equal("0|Controparte", Ui.Column(Ui.Main.LstParti, 3))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PartyLeftAsItWasWithoutPartTypes()
+        Sample.MapAll()
+        Db.Execute("DELETE FROM ax_def_parti")
+        Dim oHome As New Home()
+        oHome.WriteExport(Sample.Export())
+        oHome.Run(AddressOf NoPartTypes_Child)
+    End Sub
+
+    Public Shared Sub NoPartTypes_Child()
+        Ui.Run(AddressOf Startup.Main,
+               Sub()
+                   Ui.ClickItem(Ui.Main.LstParti, "Attore")
+                   Ui.Click(Ui.Main.CmdUpdateParti)
+                   Assert.Equal("0|0", Ui.Column(Ui.Main.LstParti, 2))
                End Sub)
     End Sub
 
