@@ -674,7 +674,7 @@ Partial Public Class FrmMain
     Private Sub Cmd_Cancella_A_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cmd_Cancella_A.Click
         Dim nEsito As Single
         ' The Single holds the numeric MsgBoxResult; only Yes deletes.
-        nEsito = MsgBox("Eliminare il record selezionato? (L'operazione non potrà essere annullata)", vbCritical + vbYesNo + vbQuestion, "Cancellazio Riga")
+        nEsito = MsgBox("Eliminare il record selezionato? (L'operazione non potrà essere annullata)", vbCritical + vbYesNo, "Cancellazio Riga")
         If nEsito = vbYes Then
             ' SelId_A comes from CLng, so the concatenated value is numeric.
             Dim sSQL As String = "DELETE FROM ax_pw_parametri_dettagli WHERE Id = " & SelId_A
@@ -693,7 +693,7 @@ Partial Public Class FrmMain
 
     Private Sub Cmd_Cancella_B_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cmd_Cancella_B.Click
         Dim nEsito As Single
-        nEsito = MsgBox("Eliminare il record selezionato? (L'operazione non potrà essere annullata)", vbCritical + vbYesNo + vbQuestion, "Cancellazio Riga")
+        nEsito = MsgBox("Eliminare il record selezionato? (L'operazione non potrà essere annullata)", vbCritical + vbYesNo, "Cancellazio Riga")
         If nEsito = vbYes Then
             Dim sSQL As String = "DELETE FROM ax_pw_parametri_dettagli WHERE Id = " & SelId_B
             Using cmd = New OleDbCommand(sSQL, clsMain.CNALEX)
@@ -710,7 +710,7 @@ Partial Public Class FrmMain
 
     Private Sub Cmd_Cancella_C_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cmd_Cancella_C.Click
         Dim nEsito As Single
-        nEsito = MsgBox("Eliminare il record selezionato? (L'operazione non potrà essere annullata)", vbCritical + vbYesNo + vbQuestion, "Cancellazio Riga")
+        nEsito = MsgBox("Eliminare il record selezionato? (L'operazione non potrà essere annullata)", vbCritical + vbYesNo, "Cancellazio Riga")
         If nEsito = vbYes Then
             Dim sSQL As String = "DELETE FROM ax_pw_parametri_dettagli WHERE Id = " & SelId_C
             Using cmd = New OleDbCommand(sSQL, clsMain.CNALEX)

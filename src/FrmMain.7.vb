@@ -236,15 +236,15 @@ Partial Public Class FrmMain
 
         sFullName = lstCartelle.SelectedItem.ToString & "\" & sFullName
 
+        ' The source is deleted only once it was copied, so an already filed name keeps the
+        ' download. End then closes the whole application.
         If My.Computer.FileSystem.FileExists(sFullName) Then
             MsgBox("File esiste già")
         Else
             My.Computer.FileSystem.CopyFile(txtFileName, sFullName)
             MsgBox("File archiviato con successo")
+            My.Computer.FileSystem.DeleteFile(txtFileName)
         End If
-        ' The source is deleted whether or not it was copied, so an already filed name discards
-        ' the download. End then closes the whole application.
-        My.Computer.FileSystem.DeleteFile(txtFileName)
         End
 
     End Sub

@@ -59,7 +59,7 @@ Public Class FileTests
         Assert.Contains("MSG Verifica Attivazione: Errore nella verifica delle licenze, contattare il supporto melronix. (http://help.support.example/)" & vbLf &
                         "MSG alrilor: Nessuna Cartella di Destinazione è Selezionata" & vbLf & "MSG alrilor: File esiste già", sOut)
         Assert.Equal("vecchia", File.ReadAllText(Path.Combine(oHome.Folder, "pratica/Atti/posta.eml")))
-        Assert.False(File.Exists(sDocument))
+        Assert.Equal("nuova", File.ReadAllText(sDocument))
     End Sub
 
     Public Shared Sub FileMail_Child()
