@@ -14,10 +14,10 @@ Partial Public Class FrmMain
         Dim sSQLInsert As String
         Dim cmd As OleDbCommand
         Dim rsLocal As OleDbDataReader
-        Dim sRetVal As Long
+        Dim nRetVal As Long
         sDescrizione = Set2MaximumLen(sDescrizione, 255)
 
-        sRetVal = 0
+        nRetVal = 0
         sSQL = "SELECT uf_id_sezione FROM ax_uffici_sezioni WHERE uf_desc_sezione = ?"
         cmd = New OleDbCommand(sSQL, CNALEX)
         cmd.Parameters.AddWithValue("uf_desc_sezione", sDescrizione)
@@ -28,7 +28,7 @@ Partial Public Class FrmMain
         If rsLocal.HasRows Then
             rsLocal.Read()
             ' Ho trovato la sezione ritorno il suo ID
-            sRetVal = rsLocal.Item("uf_id_sezione").ToString
+            nRetVal = rsLocal.Item("uf_id_sezione").ToString
             rsLocal.Close()
         Else
 
@@ -47,12 +47,12 @@ Partial Public Class FrmMain
 
                 ' This runs on the same connection right after the insert, so @@Identity yields
                 ' the ID just created.
-                sRetVal = cmdInsert.ExecuteScalar
+                nRetVal = cmdInsert.ExecuteScalar
 
             End Using
 
         End If
-        GetSezione = sRetVal
+        GetSezione = nRetVal
     End Function
 
     ''' <summary>
@@ -201,7 +201,7 @@ Partial Public Class FrmMain
         MsgBox("MelroNix per PolisWeb Versione " & My.Application.Info.Version.ToString, vbInformation)
     End Sub
 
-    Private Sub HelpdeskMelroNixToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpdeskSelreliaProToolStripMenuItem.Click
+    Private Sub HelpdeskSelreliaProToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpdeskSelreliaProToolStripMenuItem.Click
         Help.ShowHelp(Me, "http://helpdesk.example/", "")
 
     End Sub
@@ -214,7 +214,7 @@ Partial Public Class FrmMain
     ''' Copies the file in txtFileName into the selected folder, under the name taken from
     ''' txtNomeFile.
     ''' </summary>
-    Private Sub cmdAddFileMelroNix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddFileSelreliaPro.Click
+    Private Sub cmdAddFileSelreliaPro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddFileSelreliaPro.Click
         Dim i As Integer
         Dim sFullName As String
 

@@ -315,7 +315,7 @@ Partial Public Class FrmMain
 
     ''' <summary>
     ''' Order matters here. Mem_A, Mem_B and Mem_C fill LstMemory, Parti_Ver reads it, and only then
-    ''' does Search_Pratique run.
+    ''' does Search_Pratiche run.
     ''' </summary>
     Private Sub MainOpenData()
 
@@ -333,7 +333,7 @@ Partial Public Class FrmMain
 
             Call Parti_Ver()
 
-            Call Search_Pratique()
+            Call Search_Pratiche()
         End If
 
     End Sub
@@ -360,7 +360,7 @@ Partial Public Class FrmMain
         Next
     End Sub
 
-    Private Function IsParte(ByVal sId As Long) As Boolean
+    Private Function IsParte(ByVal nId As Long) As Boolean
         Dim bRet As Boolean
         bRet = False
 
@@ -368,7 +368,7 @@ Partial Public Class FrmMain
         Dim Dr As OleDb.OleDbDataReader = Nothing
         Dim sSql As String
 
-        sSql = "SELECT * FROM ax_pw_parametri_dettagli WHERE Id = " & sId
+        sSql = "SELECT * FROM ax_pw_parametri_dettagli WHERE Id = " & nId
 
         Cmd = New OleDbCommand(sSql, clsMain.CNALEX)
         Dr = Cmd.ExecuteReader()
@@ -513,14 +513,14 @@ Partial Public Class FrmMain
     ''' Returns Tipo_utilizzo for the label, or 0 if there is none. It is called only after
     ''' SearchItem has found the label.
     ''' </summary>
-    Private Function SearchAssItem(ByVal sEtichetta) As Int64
+    Private Function SearchUtilizzoItem(ByVal sEtichetta) As Int64
         Dim CmdVoce As OleDb.OleDbCommand
         Dim drVoce As OleDb.OleDbDataReader = Nothing
 
-        Dim nId As Int64
+        Dim nUtilizzo As Int64
         Dim sSql As String
 
-        nId = 0
+        nUtilizzo = 0
 
         sSql = "SELECT * FROM ax_pw_parametri_dettagli WHERE Etichetta = ?"
 
@@ -529,12 +529,12 @@ Partial Public Class FrmMain
         drVoce = CmdVoce.ExecuteReader()
         If drVoce.HasRows Then
             drVoce.Read()
-            nId = drVoce.Item("Tipo_utilizzo")
+            nUtilizzo = drVoce.Item("Tipo_utilizzo")
         End If
         drVoce.Close()
         drVoce = Nothing
 
-        SearchAssItem = nId
+        SearchUtilizzoItem = nUtilizzo
     End Function
 
     ''' <summary>
@@ -593,7 +593,7 @@ Partial Public Class FrmMain
                         ' With duplicate labels, only the first row returned is used.
                         nId = SearchItem(sEtichetta)
                         If nId > 0 Then
-                            nUtilizzo = SearchAssItem(sEtichetta)
+                            nUtilizzo = SearchUtilizzoItem(sEtichetta)
                             AddListMem(nId, sEtichetta, sData, sValore, 1, nUtilizzo)
                         End If
                     End If
@@ -647,7 +647,7 @@ Partial Public Class FrmMain
                     If sEtichetta.Length > 0 Then
                         nId = SearchItem(sEtichetta)
                         If nId > 0 Then
-                            nUtilizzo = SearchAssItem(sEtichetta)
+                            nUtilizzo = SearchUtilizzoItem(sEtichetta)
                             AddListMem(nId, sEtichetta, sData, sValore, 2, nUtilizzo)
                         End If
                     End If
@@ -699,7 +699,7 @@ Partial Public Class FrmMain
                     If sEtichetta.Length > 0 Then
                         nId = SearchItem(sEtichetta)
                         If nId > 0 Then
-                            nUtilizzo = SearchAssItem(sEtichetta)
+                            nUtilizzo = SearchUtilizzoItem(sEtichetta)
                             AddListMem(nId, sEtichetta, sData, sValore, 3, nUtilizzo)
                         End If
                     End If

@@ -3,9 +3,6 @@ Imports System.Data.OleDb
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents HelpdeskMelroNixToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents cmdAddFileMelroNix As System.Windows.Forms.Button
-
     ''' <summary>
     ''' End stops the process at once; no FormClosing or Dispose code runs, so nothing pending is
     ''' saved on this path.

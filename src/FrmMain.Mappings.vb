@@ -415,7 +415,7 @@ Partial Public Class FrmMain
         Dim sAssegnazione As String
         Dim bRicerca As Boolean
         Dim bCampoSpeciale As Boolean
-        Dim bCampoSpecialeTipo As Integer
+        Dim nTipo_Campo_Speciale As Integer
         Dim sSottoTipo As String
         Dim nTipoUtilizzo As Integer
 
@@ -439,30 +439,30 @@ Partial Public Class FrmMain
         Select Case sAssegnazione
             Case "Parte"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 1
+                nTipo_Campo_Speciale = 1
                 sSottoTipo = Me.CmbPosizioneProc_A.Text
             Case "Scadenza"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 2
+                nTipo_Campo_Speciale = 2
                 sSottoTipo = ""
 
             Case "Riferimento/Sezione"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 3
+                nTipo_Campo_Speciale = 3
                 sSottoTipo = ""
 
             Case "Materia"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 4
+                nTipo_Campo_Speciale = 4
                 sSottoTipo = ""
 
             Case "Stato"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 5
+                nTipo_Campo_Speciale = 5
                 sSottoTipo = ""
             Case Else
                 bCampoSpeciale = False
-                bCampoSpecialeTipo = 0
+                nTipo_Campo_Speciale = 0
                 sSottoTipo = ""
         End Select
 
@@ -476,7 +476,7 @@ Partial Public Class FrmMain
             cmd.Parameters.AddWithValue("IdSezione", nSezione)
             cmd.Parameters.AddWithValue("Etichetta", sEtichetta)
             cmd.Parameters.AddWithValue("Campo_Speciale", bCampoSpeciale)
-            cmd.Parameters.AddWithValue("tipo_campo_speciale", bCampoSpecialeTipo)
+            cmd.Parameters.AddWithValue("tipo_campo_speciale", nTipo_Campo_Speciale)
             cmd.Parameters.AddWithValue("Campo_Ricerca", bRicerca)
             cmd.Parameters.AddWithValue("Assegnazione", sAssegnazione)
             cmd.Parameters.AddWithValue("Pos_Proc", sSottoTipo)
@@ -507,7 +507,7 @@ Partial Public Class FrmMain
         Dim sAssegnazione As String
         Dim bRicerca As Boolean
         Dim bCampoSpeciale As Boolean
-        Dim bCampoSpecialeTipo As Integer
+        Dim nTipo_Campo_Speciale As Integer
         Dim sSottoTipo As String
         Dim nTipoUtilizzo As Integer
 
@@ -522,30 +522,30 @@ Partial Public Class FrmMain
         Select Case sAssegnazione
             Case "Parte"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 1
+                nTipo_Campo_Speciale = 1
                 sSottoTipo = Me.CmbPosizioneProc_B.Text
             Case "Scadenza"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 2
+                nTipo_Campo_Speciale = 2
                 sSottoTipo = ""
 
             Case "Riferimento/Sezione"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 3
+                nTipo_Campo_Speciale = 3
                 sSottoTipo = ""
 
             Case "Materia"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 4
+                nTipo_Campo_Speciale = 4
                 sSottoTipo = ""
 
             Case "Stato"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 5
+                nTipo_Campo_Speciale = 5
                 sSottoTipo = ""
             Case Else
                 bCampoSpeciale = False
-                bCampoSpecialeTipo = 0
+                nTipo_Campo_Speciale = 0
                 sSottoTipo = ""
         End Select
 
@@ -556,7 +556,7 @@ Partial Public Class FrmMain
             cmd.Parameters.AddWithValue("IdSezione", nSezione)
             cmd.Parameters.AddWithValue("Etichetta", sEtichetta)
             cmd.Parameters.AddWithValue("Campo_Speciale", bCampoSpeciale)
-            cmd.Parameters.AddWithValue("tipo_campo_speciale", bCampoSpecialeTipo)
+            cmd.Parameters.AddWithValue("tipo_campo_speciale", nTipo_Campo_Speciale)
             cmd.Parameters.AddWithValue("Campo_Ricerca", bRicerca)
             cmd.Parameters.AddWithValue("Assegnazione", sAssegnazione)
             cmd.Parameters.AddWithValue("Pos_Proc", sSottoTipo)
@@ -587,7 +587,7 @@ Partial Public Class FrmMain
         Dim sAssegnazione As String
         Dim bRicerca As Boolean
         Dim bCampoSpeciale As Boolean
-        Dim bCampoSpecialeTipo As Integer
+        Dim nTipo_Campo_Speciale As Integer
         Dim sSottoTipo As String
         Dim nTipoUtilizzo As Integer
 
@@ -603,30 +603,30 @@ Partial Public Class FrmMain
         Select Case sAssegnazione
             Case "Parte"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 1
+                nTipo_Campo_Speciale = 1
                 sSottoTipo = Me.CmbPosizioneProc_C.Text
             Case "Scadenza"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 2
+                nTipo_Campo_Speciale = 2
                 sSottoTipo = ""
 
             Case "Riferimento/Sezione"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 3
+                nTipo_Campo_Speciale = 3
                 sSottoTipo = ""
 
             Case "Materia"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 4
+                nTipo_Campo_Speciale = 4
                 sSottoTipo = ""
 
             Case "Stato"
                 bCampoSpeciale = True
-                bCampoSpecialeTipo = 5
+                nTipo_Campo_Speciale = 5
                 sSottoTipo = ""
             Case Else
                 bCampoSpeciale = False
-                bCampoSpecialeTipo = 0
+                nTipo_Campo_Speciale = 0
                 sSottoTipo = ""
         End Select
 
@@ -638,7 +638,7 @@ Partial Public Class FrmMain
             cmd.Parameters.AddWithValue("IdSezione", nSezione)
             cmd.Parameters.AddWithValue("Etichetta", sEtichetta)
             cmd.Parameters.AddWithValue("Campo_Speciale", bCampoSpeciale)
-            cmd.Parameters.AddWithValue("tipo_campo_speciale", bCampoSpecialeTipo)
+            cmd.Parameters.AddWithValue("tipo_campo_speciale", nTipo_Campo_Speciale)
             cmd.Parameters.AddWithValue("Campo_Ricerca", bRicerca)
             cmd.Parameters.AddWithValue("Assegnazione", sAssegnazione)
             cmd.Parameters.AddWithValue("Pos_Proc", sSottoTipo)

@@ -10,7 +10,7 @@ Partial Public Class FrmMain
     ''' client names through the case references. Any match selects the existing-case option; no
     ''' match selects the new-item option.
     ''' </summary>
-    Private Sub Search_Pratique()
+    Private Sub Search_Pratiche()
         Dim CMD As OleDbCommand
         Dim RSP As OleDbDataReader
         Dim Nrec As Integer = 0
@@ -76,7 +76,7 @@ Partial Public Class FrmMain
                             'verifico se è un campo speciale
                             Wh_He &= " (Descrizione_stato = '" & cTxtOriginale & "') "
                         Else
-                            Str_Campo = Estrapola_Campo(RSP("Assegnazione").ToString) 'Traduce la chiave Etrix in campo pratica SQK
+                            Str_Campo = Estrapola_Campo(RSP("Assegnazione").ToString) 'Traduce la chiave Etrix in campo pratica SQL
                             ' "0" means the key has no translation, so the field adds no
                             ' condition. The jump still reaches the reader close below.
                             If Str_Campo = "0" Then GoTo Fine
