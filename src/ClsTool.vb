@@ -29,7 +29,6 @@ Public Class ClsTool
 
     Public Function SelezionaProfilo(sPath As String) As String
         SelezionaProfilo = ""
-        Dim myIni As New cIniFile
         Dim numProfili As Integer
         Dim sTMP As String
         Dim sProtset As String = sPath & "\profili.ini"
@@ -57,7 +56,6 @@ Public Class ClsTool
             ' With no profiles listed, the base folder is used.
             SelezionaProfilo = sPath
         End If
-        myIni = Nothing
 
     End Function
 

@@ -28,7 +28,7 @@ Partial Public Class FrmMain
         If rsLocal.HasRows Then
             rsLocal.Read()
             ' Ho trovato la sezione ritorno il suo ID
-            nRetVal = rsLocal.Item("uf_id_sezione").ToString
+            nRetVal = rsLocal.Item("uf_id_sezione")
             rsLocal.Close()
         Else
 
@@ -255,14 +255,11 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Function Set2MaximumLen(ByVal Stringa As String, ByVal maxLen As Integer) As String
 
-        Dim ret As String
-
         Stringa = RTrim(Stringa)
         If Len(Stringa) > maxLen Then
             Stringa = Mid(Stringa, 1, maxLen)
         End If
-        ret = Stringa
-        Set2MaximumLen = ret
+        Set2MaximumLen = Stringa
 
     End Function
 

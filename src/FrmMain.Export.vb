@@ -444,7 +444,7 @@ Partial Public Class FrmMain
         bRisult = False
 
         For Each LstItem In LstParti.Items
-            If LstItem.SubItems(2).Text.ToString = "C" Then
+            If LstItem.SubItems(2).Text = "C" Then
                 bRisult = True
             End If
         Next

@@ -362,7 +362,6 @@ Partial Public Class FrmMain
         Dim sSql As String
         Dim rValue As Long
 
-        cmd = New OleDbCommand(sSql, CNALEX)
         sSql = "SELECT sz_id_sezione FROM ax_sezioni WHERE sz_descrizione = ?"
 
         rValue = 0
@@ -393,7 +392,6 @@ Partial Public Class FrmMain
         Dim sSql As String
         Dim rValue As Long
 
-        cmd = New OleDbCommand(sSql, CNALEX)
         sSql = "SELECT re_id_responsabile FROM ax_responsabili WHERE re_nome = ?"
 
         rValue = 0
@@ -427,8 +425,6 @@ Partial Public Class FrmMain
 
         Dim rsId As Long
         Dim nSez As String
-
-        cmd = New OleDbCommand(sSql, CNALEX)
 
         CmbResponsabile.Items.Clear()
         CmbTitolare.Items.Clear()

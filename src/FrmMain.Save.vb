@@ -12,23 +12,18 @@ Partial Public Class FrmMain
         ' Holds up to 101 column/value pairs (rows 0 to 100). Column 0 is the ax_pratiche column
         ' name and column 1 is its value. The counter i is the number of rows filled.
         Dim sListaCampo(100, 2) As String
-        Dim nDimLista As Integer
         Dim bValoreTrovato As Boolean
         Dim Extra As String
         Dim i As Integer
         Dim dr As OleDbDataReader
         Dim sCampo As String
         Dim Ag_Data As String
-        Dim nIdANA As Long
         Dim ncod_materia As Long
         Dim ncod_stato As Long
         Dim ncod_esito As Long
-        Dim ncod_respo As Long
         Dim ColLinea(2) As String
         Dim j As Integer
         Dim item As ListViewItem
-        Dim Oggetto As String
-        Dim nSoloPrimo As Integer
 
         Dim nIdPratica As Long
         Dim nIdAnagrafe As Long
@@ -38,7 +33,6 @@ Partial Public Class FrmMain
         Dim cmdUpdateOggetto As OleDbCommand
         Dim tipo_riferimento As String
         Dim contact_id As Long
-        Dim rifTipo As Long
         Dim nId_respo As Long
         Dim sPratDaInserire As String
         Dim nId_parametro As Long
@@ -283,7 +277,7 @@ Partial Public Class FrmMain
                             If Extra = "pr_prox_udienza" Then
                                 Select Case dr("Tipo_Utilizzo")
                                     Case 0 ' all'utente
-                                        Ag_Data = (sCampo)
+                                        Ag_Data = sCampo
                                         ' A 13-character value with no colon, a 10-character date,
                                         ' a space and a two-digit hour, gets ":00:00" appended so
                                         ' it carries minutes and seconds.
@@ -296,7 +290,7 @@ Partial Public Class FrmMain
                                         i = i + 1
                                     Case 1 ' utenti iniziali
                                         If nRigaSelez = 0 Then
-                                            Ag_Data = (sCampo)
+                                            Ag_Data = sCampo
                                             If InStr(1, Ag_Data, ":") = 0 And Len(Ag_Data) = 13 Then Ag_Data = Ag_Data & ":00:00"
                                             If Scadenza_Exist(nIdPratica, Ag_Data, " ", 1) = False Then
                                                 Insert_Scadenza(Ag_Data, nId_respo, nIdPratica, nIdAnagrafe, Pu_id_udienza, " ", True)
@@ -307,7 +301,7 @@ Partial Public Class FrmMain
                                         End If
                                     Case 2 ' utenti nuovi
                                         If nRigaSelez = 1 Then
-                                            Ag_Data = (sCampo)
+                                            Ag_Data = sCampo
                                             If InStr(1, Ag_Data, ":") = 0 And Len(Ag_Data) = 13 Then Ag_Data = Ag_Data & ":00:00"
                                             If Scadenza_Exist(nIdPratica, Ag_Data, " ", 1) = False Then
                                                 Insert_Scadenza(Ag_Data, nId_respo, nIdPratica, nIdAnagrafe, Pu_id_udienza, " ", True)
@@ -457,7 +451,6 @@ Partial Public Class FrmMain
     ''' case. An unknown name returns False so the caller creates the contact.
     ''' </summary>
     Private Function Cont_Pra(ByVal sRagione_Sociale As String, ByVal nIdPratica As Long) As Boolean
-        Dim bFound As Boolean = False
         Dim bFoundOne As Boolean = False
         Dim nId_Anagrafe As Long
 
@@ -554,7 +547,6 @@ Partial Public Class FrmMain
         Dim cmd As OleDbCommand
         Dim dr As OleDbDataReader
         Dim codice As Integer
-        Dim resultat As Integer
         Dim flag_numerazione As Integer
         Dim n As String
 
@@ -617,7 +609,7 @@ Partial Public Class FrmMain
     End Function
 
     Private Function Prossimo_codice_pratica_Annuale() As String
-        Dim sql, valore As String
+        Dim sql As String
         ' anno1 holds the last two digits of the current year.
         Dim anno1 As String = Mid(Year(Now).ToString, 3)
         Dim nCodiceSezione As Long
@@ -688,7 +680,6 @@ Partial Public Class FrmMain
         ''inserisce un cliente in anagrafe e ritorna l'id_anagrafe
         Dim SQLstring As String
         Dim contact_id As Long
-        Dim bInserting As Boolean = False
 
 
         contact_id = Contact_Exist(sRagione_Sociale)
@@ -731,7 +722,7 @@ Partial Public Class FrmMain
         dr = cmd.ExecuteReader
         If dr.HasRows Then
             dr.Read()
-            nId = dr.Item("id_materia").ToString()
+            nId = dr.Item("id_materia")
             dr.Close()
         Else 'non esiste, inserisco
             dr.Close()
@@ -773,7 +764,7 @@ Partial Public Class FrmMain
         dr = cmd.ExecuteReader
         If dr.HasRows Then
             dr.Read()
-            nId = dr.Item("id_stato").ToString()
+            nId = dr.Item("id_stato")
             dr.Close()
         Else 'non esiste, inserisco
             dr.Close()
@@ -787,7 +778,7 @@ Partial Public Class FrmMain
             Using cmdInsert = New OleDbCommand(sql, clsMain.CNALEX)
                 cmdInsert.CommandType = CommandType.Text
                 cmdInsert.Parameters.AddWithValue("Descrizione_stato", sDescrizione)
-                cmdInsert.Parameters.AddWithValue("st_aggiorna_pratica", CBool(1))
+                cmdInsert.Parameters.AddWithValue("st_aggiorna_pratica", True)
                 cmdInsert.ExecuteNonQuery()
                 cmdInsert.CommandText = cmdInsertPot
                 nId = cmdInsert.ExecuteScalar

@@ -118,10 +118,10 @@ Fine:
         Me.LstPratiche.Items.Clear()
         ' Used only when no stored field produced a header condition. It matches cases whose
         ' non-empty reference number appears anywhere inside Testo_Acq.
-        If CStr(Wh_He) = "" Then Wh_He = "  ( CHARINDEX(pr_rifnum, '" & Replace(Testo_Acq, "'", "''") & "') > 0   AND isnull(pr_rifnum,'') > ''  ) "
+        If Wh_He = "" Then Wh_He = "  ( CHARINDEX(pr_rifnum, '" & Replace(Testo_Acq, "'", "''") & "') > 0   AND isnull(pr_rifnum,'') > ''  ) "
         ' Used only when no stored field produced a name condition. It matches clients whose
         ' trimmed name appears inside Testo_Acq.
-        If CStr(wh_rif) = "" Then wh_rif = " CHARINDEX(RTRIM(ragione_sociale), '" & Replace(Testo_Acq, "'", "''") & "') > 0  "
+        If wh_rif = "" Then wh_rif = " CHARINDEX(RTRIM(ragione_sociale), '" & Replace(Testo_Acq, "'", "''") & "') > 0  "
 
         CMD = New OleDbCommand(SelectStr & Wh_He, CNALEX)
         RSP = CMD.ExecuteReader

@@ -16,11 +16,9 @@ Public Module clsMain
     ''' read.
     ''' </summary>
     Public Function ReadIni() As Boolean
-        Dim objIni As cIniFile
         Dim csTool As ClsTool = New ClsTool
         Dim PATH_SELRELIA_QUERY As String = csTool.GetAppDataFolder & "\alexql.ini"
         If Dir(PATH_SELRELIA_QUERY) > "" Then
-            objIni = New cIniFile
             SERVER_NAME = cIniFile.ReadIni(PATH_SELRELIA_QUERY, "Connection String", "Data Source")
             DATABASE_NAME = cIniFile.ReadIni(PATH_SELRELIA_QUERY, "Connection String", "Initial Catalog")
             USER_NAME = cIniFile.ReadIni(PATH_SELRELIA_QUERY, "Connection String", "User ID")
@@ -37,10 +35,9 @@ Public Module clsMain
 
 
     Public Sub Db_Conn_Str()
-        Dim tConn_Def As Object
         ' With SSPI the stored user name and password are left out of the string.
         If INTEGRATED_SECURITY Then
-            tConn_Def = _
+            CONNECTION_STRING = _
             "Provider=" & "SQLOLEDB.1" & _
                 ";Integrated Security=SSPI" & _
                 ";Persist Security Info=False" & _
@@ -48,7 +45,7 @@ Public Module clsMain
                 ";Data Source=" & SERVER_NAME & _
                 ";"
         Else
-            tConn_Def = _
+            CONNECTION_STRING = _
             "Provider=" & "SQLOLEDB.1" & _
                 ";Integrated Security=" & _
                 ";Persist Security Info=False" & _
@@ -58,18 +55,17 @@ Public Module clsMain
                 ";Data Source=" & SERVER_NAME & _
                 ";Use Procedure for Prepare=1;Auto Translate=True;Packet Size=4096;"
         End If
-        CONNECTION_STRING = tConn_Def
     End Sub
     Public Function Open_Db() As Boolean
         Open_Db = False
         ' Open failures set Err instead of throwing; a nonzero Err.Number is the only failure
-        ' signal. 16 is MsgBoxStyle.Critical.
+        ' signal.
         On Error Resume Next
         CNALEX = New OleDbConnection(CONNECTION_STRING)
         CNALEX.Open()
 
         If Err.Number Then
-            MsgBox("[" & Err.Number & "] - " & (Err.Description), 16, "Apertura Connession")
+            MsgBox("[" & Err.Number & "] - " & Err.Description, MsgBoxStyle.Critical, "Apertura Connession")
             Return False
         End If
         Return True
