@@ -4,14 +4,6 @@ Imports System.Data.OleDb
 
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
-#Region "Parametri"
-
-#End Region
-
-#Region "Controlli"
-
-#End Region
-
 #Region "Parametri C"
     ''' <summary>
     ''' Loads the mapping row SelId_C into the section C editing controls.

@@ -81,9 +81,5 @@ Partial Public Class FrmMain
     Friend WithEvents txtNomeFile As System.Windows.Forms.TextBox
     Friend WithEvents lblNomeFile As System.Windows.Forms.Label
     Friend WithEvents Label27 As System.Windows.Forms.Label
-    ''' <summary>
-    ''' The Text property of a TextBox is always a string, so reading a day count from it requires a
-    ''' numeric conversion, which fails on empty or non-numeric input unless it is checked first.
-    ''' </summary>
     Friend WithEvents txtGiorniPreAvviso As System.Windows.Forms.TextBox
 End Class
